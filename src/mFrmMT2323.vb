@@ -354,6 +354,7 @@ Public Class mFrmMT2323
 
         '画面定義Xmlファイル読込
         Call subXml_画面定義_Read()
+        If Me.IsDisposed Then Exit Sub
 
 
         'システムマスタ取得
@@ -393,6 +394,7 @@ Public Class mFrmMT2323
     Private Sub FrmMT2323_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         Dim intI As Integer
+        If Me.IsDisposed Then Exit Sub          '画面定義エラーでLoad中に閉じた
 
 #Region "　起動時共通処理"
 
@@ -429,7 +431,7 @@ Public Class mFrmMT2323
             ' ヘッダー制御'
             .CntHP.mcntHP_Init()
             .CntHP.mcntHP_NAME(0) = gHeaderTitle
-            .CntHP.mcntHP_NAME(1) = gstrName
+            .CntHP.mcntHP_NAME(1) = gstrIni名称
             .CntHP.mcntHP_NAME(2) = gstrVER
             .CntHP.mcntHP_NAME(3) = "店舗番号:"
             .CntHP.mcntHP_NAME(4) = Format$(gintIni店舗, "####0")
@@ -444,6 +446,7 @@ Public Class mFrmMT2323
 
             'フッター制御
             .CntFP.mcntFP_Init()
+            gcntFP = .CntFP
             .CntFP.mcntFPintF_FUNC(0) = C_LOGICAL_TRUE
             .CntFP.mcntFPintF_FUNC(C_F終了) = C_LOGICAL_TRUE
 
@@ -532,6 +535,7 @@ Public Class mFrmMT2323
             Call subCommand_処理()
 
             .ShowDialog()
+            Me.Enabled = True                   'Mono は無効のフォームを閉じない
             Me.Close()
         End With
 #End Region
@@ -600,6 +604,7 @@ Public Class mFrmMT2323
                 End If
                 objDB = Nothing
                 sr.Close()
+                Me.Enabled = True
                 Me.Close()
             End Try
 
