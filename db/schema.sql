@@ -10,7 +10,7 @@ CREATE TABLE snamemf (          -- その他名
     main    integer NOT NULL,
     sub     bigint  NOT NULL,
     name    varchar(40) NOT NULL DEFAULT '',
-    value1  numeric(15,2) NOT NULL DEFAULT 0,
+    value1  numeric NOT NULL DEFAULT 0,
     PRIMARY KEY (kaisya, main, sub)
 );
 
@@ -86,8 +86,8 @@ CREATE TABLE urtzm (            -- 日別商品移動（hiduke：yyyyMMdd）
     report   integer NOT NULL DEFAULT 0,
     regi     integer NOT NULL DEFAULT 0,
     itaku    integer NOT NULL DEFAULT 0,
-    sir_kosu numeric(15,2) NOT NULL DEFAULT 0,
-    sir_dkei numeric(15,2) NOT NULL DEFAULT 0
+    sir_kosu numeric NOT NULL DEFAULT 0,
+    sir_dkei numeric NOT NULL DEFAULT 0
 );
 CREATE INDEX urtzm_idx_1 ON urtzm (tenpo, hiduke);
 

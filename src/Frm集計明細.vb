@@ -43,9 +43,10 @@ Public Class Frm集計明細
         Next
     End Sub
 
-    Private Sub Frm集計明細_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    '最小化で開くので Shown は来ない：Load で集計して閉じる
+    Private Sub Frm集計明細_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call sub集計処理()
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     '集計キー順にGROUP BY、絞込みはパラメータで

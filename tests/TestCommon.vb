@@ -72,14 +72,15 @@ Public Module TestCommon
     Public Function fnc画面起動(ByVal subAction As Action) As mFrmMT2323
         Dim frm As New mFrmMT2323
         Dim blnDone As Boolean = False
-        Using tmr As New Timer With {.Interval = 100}
+        Using tmr As New Timer With {.Interval = 100}, tmrMsg As New Timer With {.Interval = 100}
+            AddHandler tmrMsg.Tick, AddressOf subメッセージ応答
             AddHandler tmr.Tick, Sub(sender, e)
-                                     subメッセージ応答(sender, e)
                                      If Not blnDone AndAlso gFrmプリント範囲 IsNot Nothing AndAlso gFrmプリント範囲.Visible Then
                                          blnDone = True
                                          subAction()
                                      End If
                                  End Sub
+            tmrMsg.Start()
             tmr.Start()
             frm.Show()
             Dim dtmEnd As Date = Now.AddSeconds(120)
