@@ -1,6 +1,6 @@
 ' 代替品（スタンドイン）: 市販の帳票エンジンの代わり。登録先から入手できないため、RptMT2323_Out が呼ぶ
 ' 部分だけを持つ。レイアウト（独自の簡単な XML）を読み、DataInitialize と FetchData を呼び、グループの
-' 改行・合計とページ分けをして、各ページの文字と線を Document に記録する。
+' 切替え・合計とページ分けをして、各ページの文字と線を Document に記録する。
 Namespace DataDynamics.ActiveReports
 
     ''' <summary>

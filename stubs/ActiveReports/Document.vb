@@ -7,16 +7,16 @@ Namespace DataDynamics.ActiveReports.Document
     Public Class Document
         Private Const C_DPI As Integer = 150           '画像の解像度
 
-        Public Property Width As Single                '用紙（インチ）
-        Public Property Height As Single
-        Public Property FontName As String
+        Friend Width As Single                         '用紙（インチ）
+        Friend Height As Single
+        Friend FontName As String
         Public ReadOnly Property Pages As New List(Of Page)
-        Public ReadOnly Property Bookmarks As New List(Of String)
+        Friend ReadOnly Bookmarks As New List(Of String)
 
         ''' <summary>
         ''' ページ intI の画像を作る。
         ''' </summary>
-        Public Function RenderPage(ByVal intI As Integer) As Bitmap
+        Friend Function RenderPage(ByVal intI As Integer) As Bitmap
             Dim bmp As New Bitmap(CInt(Width * C_DPI), CInt(Height * C_DPI))
             bmp.SetResolution(C_DPI, C_DPI)
             Using g As Graphics = Graphics.FromImage(bmp), pen As New Pen(Color.Black, 1), sf As New StringFormat(StringFormatFlags.NoWrap)
@@ -53,7 +53,7 @@ Namespace DataDynamics.ActiveReports.Document
                     bmp.Save(IO.Path.Combine(strDir, strJob & "_" & Format(intI + 1, "000") & ".png"), Imaging.ImageFormat.Png)
                 End Using
             Next
-            Console.WriteLine("印刷: " & Pages.Count & " ページを " & strDir & " に出力しました")
+            Console.WriteLine("PRINT: " & Pages.Count & " page(s) -> " & strDir)
         End Sub
 
         ''' <summary>
@@ -88,15 +88,15 @@ Namespace DataDynamics.ActiveReports.Document
     Public Class PageItem
         Public Property X As Single
         Public Property Y As Single
-        Public Property W As Single
-        Public Property H As Single
+        Friend W As Single
+        Friend H As Single
         Public Property Text As String
-        Public Property Size As Single
-        Public Property Bold As Boolean
-        Public Property Align As StringAlignment
-        Public Property IsLine As Boolean
-        Public Property Fill As Color
-        Public Property PageNo As Integer = -1
+        Friend Size As Single
+        Friend Bold As Boolean
+        Friend Align As StringAlignment
+        Friend IsLine As Boolean
+        Friend Fill As Color
+        Friend PageNo As Integer = -1
     End Class
 
     ''' <summary>

@@ -79,9 +79,9 @@ Namespace DataDynamics.ActiveReports
 
     Public Class GroupHeader
         Inherits Section
-        Public Property GroupField As String
-        Public Property Repeat As Boolean
-        Public Property NewPage As Boolean
+        Friend GroupField As String
+        Friend Repeat As Boolean
+        Friend NewPage As Boolean
         Friend mstrValue As String                   '今のグループの値
         Friend mblnOpen As Boolean                   '一度置かれたか
     End Class
@@ -124,20 +124,19 @@ Namespace DataDynamics.ActiveReports
     ''' コントロール。位置と大きさはセクション内のインチ（box="左 上 幅 高さ"）。
     ''' </summary>
     Public MustInherit Class ReportControl
-        Public Property Name As String
         Public Property Left As Single
-        Public Property Top As Single
-        Public Property Width As Single
-        Public Property Height As Single
         Public Property Text As String
         Public Property DataField As String
         Public Property Visible As Boolean
+        Friend msngTop As Single
+        Friend msngWidth As Single
+        Friend msngHeight As Single
         Friend msngSize As Single
         Friend mblnBold As Boolean
         Friend mAlign As StringAlignment
 
         ''' <summary>
-        ''' コントロール要素（label text line）から作る。属性: name box text field hidden size bold
+        ''' コントロール要素（label text line）から作る。属性: box text field hidden size bold
         ''' align（left center right）、text だけ sum（合計の書式）page running（SummaryRunning）。
         ''' </summary>
         Friend Shared Function Load(ByVal x As Xml.XmlElement, ByVal sngSize As Single) As ReportControl
@@ -150,11 +149,10 @@ Namespace DataDynamics.ActiveReports
             If x.HasAttribute("running") Then CType(ctl, TextBox).SummaryRunning = [Enum].Parse(GetType(SummaryRunning), x.GetAttribute("running"))
             Dim strBox() As String = Split(x.GetAttribute("box"))
             With ctl
-                .Name = x.GetAttribute("name")
                 .Left = Val(strBox(0))
-                .Top = Val(strBox(1))
-                .Width = Val(strBox(2))
-                .Height = Val(strBox(3))
+                .msngTop = Val(strBox(1))
+                .msngWidth = Val(strBox(2))
+                .msngHeight = Val(strBox(3))
                 .Text = x.GetAttribute("text")
                 .DataField = x.GetAttribute("field")
                 .Visible = x.GetAttribute("hidden") <> "1"
@@ -170,7 +168,7 @@ Namespace DataDynamics.ActiveReports
         End Sub
 
         Friend Overridable Function fncItem(ByVal sngX As Single, ByVal sngY As Single) As Document.PageItem
-            Return New Document.PageItem With {.X = sngX + Left, .Y = sngY + Top, .W = Width, .H = Height, .Text = Text, .Size = msngSize, .Bold = mblnBold, .Align = mAlign}
+            Return New Document.PageItem With {.X = sngX + Left, .Y = sngY + msngTop, .W = msngWidth, .H = msngHeight, .Text = Text, .Size = msngSize, .Bold = mblnBold, .Align = mAlign}
         End Function
     End Class
 
