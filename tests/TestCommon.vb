@@ -68,16 +68,22 @@ Public Module TestCommon
         Return frm
     End Function
 
-    'プログラムを画面から動かす：表示して、プリント範囲画面が出たらsubActionを行い、閉じるまで待つ
+    'プログラムを画面から動かす：表示して、プリント範囲画面が出たらsubActionを行い、閉じるまで待つ（中の失敗はF1で終えてから投げ直す）
     Public Function fnc画面起動(ByVal subAction As Action) As mFrmMT2323
         Dim frm As New mFrmMT2323
         Dim blnDone As Boolean = False
+        Dim exErr As Exception = Nothing
         Using tmr As New Timer With {.Interval = 100}, tmrMsg As New Timer With {.Interval = 100}
             AddHandler tmrMsg.Tick, AddressOf subメッセージ応答
             AddHandler tmr.Tick, Sub(sender, e)
                                      If Not blnDone AndAlso gFrmプリント範囲 IsNot Nothing AndAlso gFrmプリント範囲.Visible Then
                                          blnDone = True
-                                         subAction()
+                                         Try
+                                             subAction()
+                                         Catch ex As Exception
+                                             exErr = ex
+                                             If gFrmプリント範囲 IsNot Nothing Then subキー(Keys.F1)
+                                         End Try
                                      End If
                                  End Sub
             tmrMsg.Start()
@@ -89,6 +95,7 @@ Public Module TestCommon
                 Threading.Thread.Sleep(10)
             Loop
         End Using
+        If exErr IsNot Nothing Then Throw New Exception("画面操作で失敗", exErr)
         Return frm
     End Function
 
