@@ -94,58 +94,55 @@ Public Class clsシステム
 
 End Class
 
-'部門マスタ（GRUP：分類）
-Public Class cls部門
+'部門・分類マスタ共通：上位グループ（GRUP）と名称
+Public Class clsグループマスタ
     Inherits clsマスタ
 
-    Public Structure BUMONData
+    Public Structure GRUPData
         Public mintKAISYA As Integer
         Public mintCD As Integer
         Public mintGRUP As Integer
         Public mstrNAME As String
     End Structure
-    Public mudtBUMON(1) As BUMONData
+
+    Protected Function fncグループ_get(ByVal strTable As String, ByRef udt As GRUPData) As Boolean
+        Dim drow As DataRow = fnc行取得("SELECT grup, name FROM " & strTable & " WHERE kaisya = @p0 AND cd = @p1", udt.mintKAISYA, udt.mintCD)
+        If drow Is Nothing Then Return C_LOGICAL_FALSE
+        udt.mintGRUP = CInt(drow.Item("grup"))
+        udt.mstrNAME = drow.Item("name").ToString
+        Return C_LOGICAL_TRUE
+    End Function
+
+End Class
+
+'部門マスタ（GRUP：分類）
+Public Class cls部門
+    Inherits clsグループマスタ
+
+    Public mudtBUMON(1) As GRUPData
 
     Public Sub sub部門_Clear_All()
         ReDim mudtBUMON(1)
     End Sub
 
     Public Function fnc部門_get() As Boolean
-        With mudtBUMON(0)
-            Dim drow As DataRow = fnc行取得("SELECT grup, name FROM bumonmf WHERE kaisya = @p0 AND cd = @p1", .mintKAISYA, .mintCD)
-            If drow Is Nothing Then Return C_LOGICAL_FALSE
-            .mintGRUP = CInt(drow.Item("grup"))
-            .mstrNAME = drow.Item("name").ToString
-        End With
-        Return C_LOGICAL_TRUE
+        Return fncグループ_get("bumonmf", mudtBUMON(0))
     End Function
 
 End Class
 
 '分類マスタ（GRUP：大分類）
 Public Class cls分類
-    Inherits clsマスタ
+    Inherits clsグループマスタ
 
-    Public Structure BUNRIData
-        Public mintKAISYA As Integer
-        Public mintCD As Integer
-        Public mintGRUP As Integer
-        Public mstrNAME As String
-    End Structure
-    Public mudtBUNRI(1) As BUNRIData
+    Public mudtBUNRI(1) As GRUPData
 
     Public Sub sub分類_Clear_All()
         ReDim mudtBUNRI(1)
     End Sub
 
     Public Function fnc分類_get() As Boolean
-        With mudtBUNRI(0)
-            Dim drow As DataRow = fnc行取得("SELECT grup, name FROM bunrimf WHERE kaisya = @p0 AND cd = @p1", .mintKAISYA, .mintCD)
-            If drow Is Nothing Then Return C_LOGICAL_FALSE
-            .mintGRUP = CInt(drow.Item("grup"))
-            .mstrNAME = drow.Item("name").ToString
-        End With
-        Return C_LOGICAL_TRUE
+        Return fncグループ_get("bunrimf", mudtBUNRI(0))
     End Function
 
 End Class
