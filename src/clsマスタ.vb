@@ -27,8 +27,6 @@ End Class
 Public Class cls名称マスタ
     Inherits clsマスタ
 
-    Public mintKAISYA As Integer
-    Public mintCD As Integer
     Private mstrTable As String
 
     Public Sub New(ByVal strTable As String)
@@ -36,8 +34,8 @@ Public Class cls名称マスタ
     End Sub
 
     '名称（見つからなければ""）
-    Public Function fnc名称_get() As String
-        Dim drow As DataRow = fnc行取得("SELECT name FROM " & mstrTable & " WHERE kaisya = @p0 AND cd = @p1", mintKAISYA, mintCD)
+    Public Function fnc名称_get(ByVal intKAISYA As Integer, ByVal intCD As Integer) As String
+        Dim drow As DataRow = fnc行取得("SELECT name FROM " & mstrTable & " WHERE kaisya = @p0 AND cd = @p1", intKAISYA, intCD)
         If drow Is Nothing Then Return ""
         Return drow.Item("name").ToString
     End Function

@@ -282,11 +282,7 @@ Public Module mdlCommon
 #Region "　名称取得　"
 
     Public Function gFnc店舗名称取得(ByVal intTenpo As Integer) As String
-        With gobjTenpo
-            .mintKAISYA = gintIni会社
-            .mintCD = intTenpo
-            Return .fnc名称_get()
-        End With
+        Return gobjTenpo.fnc名称_get(gintIni会社, intTenpo)
     End Function
 
     ''' <summary>店舗合計（C_店全）は店舗0の商品マスタを見る。</summary>
@@ -318,19 +314,11 @@ Public Module mdlCommon
     End Function
 
     Public Function gFncﾒｰｶｰ名称取得(ByVal intCD As Integer) As String
-        With gobjMaker
-            .mintKAISYA = gintIni会社
-            .mintCD = intCD
-            Return .fnc名称_get()
-        End With
+        Return gobjMaker.fnc名称_get(gintIni会社, intCD)
     End Function
 
     Public Function gFncｸﾗｽ名称取得(ByVal intCD As Integer) As String
-        With gobjClass
-            .mintKAISYA = gintIni会社
-            .mintCD = intCD
-            Return .fnc名称_get()
-        End With
+        Return gobjClass.fnc名称_get(gintIni会社, intCD)
     End Function
 
     '現在の商品レコードのメーカー名称
