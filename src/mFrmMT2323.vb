@@ -604,7 +604,7 @@ Public Class mFrmMT2323
                 End If
                 objDB = Nothing
                 sr.Close()
-                Me.Enabled = True
+                Me.Enabled = True               'Mono は無効のフォームを閉じない
                 Me.Close()
             End Try
 
