@@ -1000,7 +1000,7 @@ Public Class RptMT2323_Out
                             dtbTitle.Rows.Add(dtrTitle)
                         End If
                         If .gudt項目Data(i).mintFlag = 10 _
-                        Or .gudt項目Data(i).mintFlag = 10 Then
+                        Or .gudt項目Data(i).mintFlag = 11 Then
                             intJ = intJ + 1
                             dtrTitle = dtbTitle.NewRow
                             dtrTitle.Item("POSY") = .gudt項目Data(i).mintPosY
