@@ -1768,7 +1768,7 @@ Public Class mFrmMT2323
     ''' </summary>
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
 
-        Dim fPreview As mFrmRptPrint = New mFrmRptPrint()
+        Dim fPreview As mFrmRptPrint
         Dim intRtn As Integer
         Dim frm店舗取消 As FrmMT2323_設定
 
@@ -1801,6 +1801,7 @@ Public Class mFrmMT2323
 
                     frm店舗取消 = New FrmMT2323_設定
                     Call frm店舗取消.ShowDialog()
+                    Call frm店舗取消.Dispose()
                     frm店舗取消 = Nothing
                     Call .CntFP.cntsubFP_Disp(1)
 
@@ -1825,7 +1826,9 @@ Public Class mFrmMT2323
 
                     gintPrintType = 1
 
+                    fPreview = New mFrmRptPrint()
                     Call fPreview.ShowDialog()
+                    Call fPreview.Dispose()
 
                     fPreview = Nothing
 
@@ -1858,7 +1861,9 @@ Public Class mFrmMT2323
 
                     gintPrintType = 2
 
+                    fPreview = New mFrmRptPrint()
                     Call fPreview.ShowDialog()
+                    Call fPreview.Dispose()
 
                     fPreview = Nothing
 
@@ -1910,7 +1915,9 @@ Public Class mFrmMT2323
 
 
                     gintPrintType = 3
+                    fPreview = New mFrmRptPrint()
                     Call fPreview.ShowDialog()
+                    Call fPreview.Dispose()
                     fPreview = Nothing
 
                 Case C_FＣＳＶ
