@@ -7,8 +7,8 @@ Imports System.IO
 Imports System.Text
 
 Imports NnsTextBox.NnsTextBox
-Imports ActiveReports
-Imports ActiveReports.Document
+Imports DataDynamics.ActiveReports
+Imports DataDynamics.ActiveReports.Document
 
 Public Class mFrmMT2323
 
