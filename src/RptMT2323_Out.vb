@@ -22,14 +22,14 @@ Public Class RptMT2323_Out
     ''' Counter for row shading in Detail_Format. DataInitialize and the key footer set it to 0
     ''' before any row uses it, so this starting 1 never reaches a printed row.
     ''' </summary>
-    Dim i As Integer = 1
+    Dim mint明細行 As Integer = 1
     Dim mintGyo As Integer
     Dim mintDataMax As Integer
     ''' <summary>
     ''' The row count is taken when the instance is constructed, so gdtbMain must be filled before
     ''' New is called. Rows added later are never fetched.
     ''' </summary>
-    Dim mintDitailMax As Integer = gdtbMain.Rows.Count
+    Dim mintDetailMax As Integer = gdtbMain.Rows.Count
     Dim mintMaxPage As Integer
     Dim mintPage As Integer
     Dim mbln1LinePrint As Boolean
@@ -584,8 +584,8 @@ Public Class RptMT2323_Out
         Fields.Add("TENPO_NM")
         Fields.Add("HINCOSI")
 
-        ' Setting i to 0 here makes the first detail row of the report even, and therefore shaded.
-        i = 0
+        ' Setting mint明細行 to 0 here makes the first detail row of the report even, and therefore shaded.
+        mint明細行 = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True
@@ -600,11 +600,11 @@ Public Class RptMT2323_Out
 
         ' The progress maximum is the row count, and FetchData puts the rows done so far into slot
         ' 1.
-        gcntFP.mcntFPintPbar(0) = mintDitailMax
+        gcntFP.mcntFPintPbar(0) = mintDetailMax
     End Sub
 
     '明細に表示するデータ
-    Private Sub RptMT2323_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptMT2323_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         ' Called once for each detail row. Each call copies row mintI of gdtbMain into the unbound
         ' Fields and then advances mintI, and EOF = True ends the data.
         Dim intSkipMeisaiKmoku_MAX, j As Integer
@@ -617,7 +617,7 @@ Public Class RptMT2323_Out
         Dim strBUMON_NM As String = ""
 
         'データがなくなった場合はEOF
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             ' With an empty gdtbMain the first call already ends the data, so no detail row
             ' prints.
             eArgs.EOF = True
@@ -745,7 +745,7 @@ Public Class RptMT2323_Out
         mintI = mintI + 1
 
         ' Slot 1 receives the count of rows done after the increment, so the last row reports
-        ' mintDitailMax of mintDitailMax. cntsubFP_Disp is called for every row fetched.
+        ' mintDetailMax of mintDetailMax. cntsubFP_Disp is called for every row fetched.
         gcntFP.mcntFPintPbar(1) = mintI
         gcntFP.cntsubFP_Disp(6)
 
@@ -765,9 +765,9 @@ Public Class RptMT2323_Out
         ' Backslashes split the bookmark into three levels: store, grouping key and product. The
         ' key caption and key name are trimmed, while codes are used as formatted.
         Detail.AddBookmark("(店舗：" & txtTENPO_KEY.Text & ")" & lblH_TENPO_NM.Text & "\(" & txtKEY_NM.Text.Trim & " :" & txtBUMON_KEY.Text & ")" & txtBUMON_KEY_NM.Text.Trim & "\(商品：" & txtSYOHN_CD.Text & ")" & txtSYOHN_NM.Text)
-        ' Even counts get Gainsboro and odd counts stay plain. Because i goes back to 0 after
+        ' Even counts get Gainsboro and odd counts stay plain. Because mint明細行 goes back to 0 after
         ' every key footer, the first, third and fifth rows of each key group are shaded.
-        If i Mod 2 = 0 Then
+        If mint明細行 Mod 2 = 0 Then
             Detail.BackColor = System.Drawing.Color.Gainsboro
         Else
             ' Nothing becomes Color.Empty, the default of the Color structure, which clears the
@@ -775,9 +775,9 @@ Public Class RptMT2323_Out
             Detail.BackColor = Nothing
         End If
 
-        ' The count goes up after the colour is chosen, so the row that sees i = 0 is the first
+        ' The count goes up after the colour is chosen, so the row that sees mint明細行 = 0 is the first
         ' one after a reset.
-        i = i + 1
+        mint明細行 = mint明細行 + 1
     End Sub
 
 
@@ -801,10 +801,10 @@ Public Class RptMT2323_Out
 
     ''' <summary>
     ''' This runs when a key group footer is formatted, after the group's last detail row. The reset
-    ''' makes the first row of the next group see i = 0 and be shaded again.
+    ''' makes the first row of the next group see mint明細行 = 0 and be shaded again.
     ''' </summary>
     Private Sub GrpFBUMON_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GrpFBUMON.Format
-        i = 0
+        mint明細行 = 0
     End Sub
 
     ''' <summary>
@@ -888,14 +888,12 @@ Public Class RptMT2323_Out
     ''' Builds the search condition list, sorts it by POSY and prints it into header slots 1 to 10.
     ''' </summary>
     Private Sub sub検索条件設定処理()
-        ' This local i hides the class field i, so setting it below does not touch the row shading
-        ' counter used by Detail_Format.
         Dim i As Integer
         Dim intmax As Integer
         Dim dtbTitle As DataTable
         Dim dtbTitle_New As New DataTable
         Dim strSort As String = " POSY "
-        Call subdtbTilet_New_Set(dtbTitle_New)
+        Call subdtbTitle_New_Set(dtbTitle_New)
         ' The count starts at -1 so that after the fill it is the index of the last row, or stays
         ' -1 when no row was added.
         intmax = -1
@@ -949,7 +947,7 @@ Public Class RptMT2323_Out
     ''' Defines the condition table. The defaults matter: a row that never sets TO prints an empty
     ''' To, and a TOFLAG of 0 keeps the range mark and To label hidden.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
         dtbtitle.Clear()
         dtbtitle.Columns.Add("NAME", GetType(String))
         dtbtitle.Columns.Add("POSY", GetType(Integer))
@@ -1230,7 +1228,7 @@ Public Class RptMT2323_Out
                             dtrTitle.Item("POSY") = .gudt項目Data(i).mintPosY
                             dtrTitle.Item("NAME") = Replace(.gudt項目Data(i).mstrName, "*", "")
                             dtrTitle.Item("FROM") = gFrmプリント範囲.txt品番From.Text
-                            dtrTitle.Item("TO") = gFrmプリント範囲.txt品番to.Text
+                            dtrTitle.Item("TO") = gFrmプリント範囲.txt品番To.Text
                             dtrTitle.Item("TOFLAG") = .gudt項目Data(i).mintToTxtFlag
 
                             dtbTitle.Rows.Add(dtrTitle)
