@@ -551,16 +551,16 @@ Public Class mFrmMT2323
         ' default definition the group's flag is 0, so nothing is applied.
         With gFrmプリント範囲
             If .gudtラジオボックス項目Data(C_ラジオ2).mintFlag = C_True Then
-                If gudtCommandData(C_ヘッダー1).mstrConnand = Nothing Then
+                If gudtCommandData(C_ヘッダー1).mstrCommand = Nothing Then
                     .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
                 Else
-                    If IsNumeric(gudtCommandData(C_ヘッダー1).mstrConnand) = False Then
+                    If IsNumeric(gudtCommandData(C_ヘッダー1).mstrCommand) = False Then
                         .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
                     Else
-                        If CInt(gudtCommandData(C_ヘッダー1).mstrConnand) = 0 Then
+                        If CInt(gudtCommandData(C_ヘッダー1).mstrCommand) = 0 Then
                             .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
                         Else
-                            Select Case CInt(gudtCommandData(C_ヘッダー1).mstrConnand)
+                            Select Case CInt(gudtCommandData(C_ヘッダー1).mstrCommand)
                                 Case 1
                                     .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm1_Chk = C_True
                                 Case 2
@@ -751,7 +751,7 @@ Public Class mFrmMT2323
 
     End Sub
 
-    '   Comman項目定義変換処理
+    '   Command項目定義変換処理
     Private Sub subＣｏｍｍａｎｄ項目定義変換処理(ByVal strData() As String)
 
         ' Field i goes to gudtCommandData(i+1) for the first five comma-separated fields; any
@@ -763,19 +763,19 @@ Public Class mFrmMT2323
             Select Case intI
 
                 Case 0
-                    gudtCommandData(C_ヘッダー1).mstrConnand = strData(0)
+                    gudtCommandData(C_ヘッダー1).mstrCommand = strData(0)
 
                 Case 1
-                    gudtCommandData(C_ヘッダー2).mstrConnand = strData(1)
+                    gudtCommandData(C_ヘッダー2).mstrCommand = strData(1)
 
                 Case 2
-                    gudtCommandData(C_ヘッダー3).mstrConnand = strData(2)
+                    gudtCommandData(C_ヘッダー3).mstrCommand = strData(2)
 
                 Case 3
-                    gudtCommandData(C_ヘッダー4).mstrConnand = strData(3)
+                    gudtCommandData(C_ヘッダー4).mstrCommand = strData(3)
 
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)
+                    gudtCommandData(5).mstrCommand = strData(4)
 
             End Select
         Next
@@ -1408,14 +1408,14 @@ Public Class mFrmMT2323
     ''' Every case does the same thing with the type passed through: type k puts the current
     ''' gudtOutTable_1 rows into month slot k, with 13 meaning the base month.
     ''' </summary>
-    Private Sub subdtbData_To_dtbMain_Syori(ByVal Type As Integer)
+    Private Sub subdtbData_To_dtbMain_Syori(ByVal intType As Integer)
 
         Dim intCNT As Integer
         Dim intI As Integer
 
         With gFrm集計明細
 
-            Select Case Type
+            Select Case intType
 
                 Case 1
                     intCNT = .gudtOutTable_1.Rows.Count
@@ -1500,13 +1500,13 @@ Public Class mFrmMT2323
     End Sub
 
     ''' <summary>
-    ''' Folds one aggregation row into gdtbMain under month slot intTYpe. The amounts go into the
+    ''' Folds one aggregation row into gdtbMain under month slot intType. The amounts go into the
     ''' per-store row when gblnItemTenpo is set, and into the all-store row keyed with TENPO = C_店全
     ''' when gblnAllTenpo is set. With both set, each source row is counted once at each level.
     ''' gItemData is shared with subMain_Insert, which reads its fields, so it must be filled before
     ''' either call.
     ''' </summary>
-    Private Sub subRowData_Syori(ByVal intTYpe As Integer, ByVal dROW As DataRow)
+    Private Sub subRowData_Syori(ByVal intType As Integer, ByVal dROW As DataRow)
         Dim objRow As DataRow
         Dim PrimaryKeyValues(2) As Object
 
@@ -1562,11 +1562,11 @@ Public Class mFrmMT2323
 
             If objRow Is Nothing = True Then
 
-                Call subMain_Insert(intTYpe)
+                Call subMain_Insert(intType)
 
             Else
 
-                Call subMain_Update(intTYpe, objRow)
+                Call subMain_Update(intType, objRow)
 
             End If
 
@@ -1600,11 +1600,11 @@ Public Class mFrmMT2323
 
             If objRow Is Nothing = True Then
 
-                Call subMain_Insert(intTYpe)
+                Call subMain_Insert(intType)
 
             Else
 
-                Call subMain_Update(intTYpe, objRow)
+                Call subMain_Update(intType, objRow)
 
             End If
 
@@ -1906,7 +1906,7 @@ Public Class mFrmMT2323
                     Call gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
                     'PDF化
-                    intRtn = subPDFFile_Out()           'PDF書き出し
+                    intRtn = fncPDFFile_Out()           'PDF書き出し
 
                     ' The report form is opened only when the path selection returned 0.
                     If intRtn <> 0 Then
@@ -2194,7 +2194,7 @@ Public Class mFrmMT2323
     End Sub
 
     '   PDF出力処理
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
         ' The PDF export reuses gobjCommDB's CSV path-selection fields. The folder is always
         ' gstrIniPDF_PATH and is not remembered afterwards. The raw selection status is returned,

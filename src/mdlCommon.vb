@@ -90,7 +90,7 @@ Public Module mdlCommon
 
     'コマンドライン定義
     Public Structure CommandData
-        Public mstrConnand As String
+        Public mstrCommand As String
     End Structure
 
     'チェックボックス・ラジオボタン グループ定義
