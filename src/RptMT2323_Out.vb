@@ -600,7 +600,7 @@ Public Class RptMT2323_Out
 
         ' The progress maximum is the row count, and FetchData puts the rows done so far into slot
         ' 1.
-        gcntFP.mcntFPintPbar(0) = mintDetailMax
+        gcntFP.mcntFPintPbar(C_最大) = mintDetailMax
     End Sub
 
     '明細に表示するデータ
@@ -660,7 +660,7 @@ Public Class RptMT2323_Out
         ' read 店舗合計 instead of a looked-up store name.
         Fields("TENPO_KEY").Value = Format(mRow_Main("TENPO"), "####0")
         ' TENPO must not be DBNull, since CInt cannot convert it.
-        If CInt(mRow_Main("TENPO")) = 99999 Then
+        If CInt(mRow_Main("TENPO")) = C_店全 Then
             Fields("H_TENPO_CD").Value = ""
             Fields("H_TENPO_NM").Value = "店舗合計"
             Fields("TENPO_CD").Value = ""
@@ -746,7 +746,7 @@ Public Class RptMT2323_Out
 
         ' Slot 1 receives the count of rows done after the increment, so the last row reports
         ' mintDetailMax of mintDetailMax. cntsubFP_Disp is called for every row fetched.
-        gcntFP.mcntFPintPbar(1) = mintI
+        gcntFP.mcntFPintPbar(C_現在) = mintI
         gcntFP.cntsubFP_Disp(6)
 
         ' In unbound mode EOF has to be set to False for every row that was filled, otherwise the
@@ -980,7 +980,7 @@ Public Class RptMT2323_Out
                         ' The store item is also listed whenever gintIni処理店舗 is not 99999, even
                         ' when its flag is off.
                         If .gudt項目Data(i).mintFlag = 1 _
-                        Or gintIni処理店舗 <> 99999 Then
+                        Or gintIni処理店舗 <> C_店全 Then
                             intJ = intJ + 1
                             dtrTitle = dtbTitle.NewRow
                             dtrTitle.Item("POSY") = .gudt項目Data(i).mintPosY
@@ -990,7 +990,7 @@ Public Class RptMT2323_Out
                             ' A To value and its flag are written only when gintIni処理店舗 is 99999.
                             ' For any other value only From prints, because TOFLAG keeps its
                             ' default of 0.
-                            If gintIni処理店舗 = 99999 Then
+                            If gintIni処理店舗 = C_店全 Then
                                 dtrTitle.Item("TO") = gFrmプリント範囲.txt店舗To.Text
                                 dtrTitle.Item("TOFLAG") = .gudt項目Data(i).mintToTxtFlag
                             End If

@@ -500,7 +500,7 @@ Public Class mFrmMT2323
             For intI = 1 To 24
                 .Fkey(intI) = .CntFP.mcntFPintF_FUNC(intI)
             Next
-            .CntFP.cntsubFP_Disp(C_F終了)
+            .CntFP.cntsubFP_Disp(1)
 
             '中止
             .mblnChk_Cancel = False
@@ -520,7 +520,7 @@ Public Class mFrmMT2323
 
             ' With processing store 99999 both the per-store and the all-store boxes start
             ' checked; otherwise only the per-store box does.
-            If gintIni処理店舗 = 99999 Then
+            If gintIni処理店舗 = C_店全 Then
                 .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = C_LOGICAL_TRUE
                 .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = C_LOGICAL_TRUE
             Else
@@ -551,30 +551,30 @@ Public Class mFrmMT2323
         ' default definition the group's flag is 0, so nothing is applied.
         With gFrmプリント範囲
             If .gudtラジオボックス項目Data(C_ラジオ2).mintFlag = C_True Then
-                If gudtCommandData(C_ヘッダー1).mstrCommand = Nothing Then
-                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
+                If gudtCommandData(1).mstrCommand = Nothing Then
+                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_LOGICAL_TRUE
                 Else
-                    If IsNumeric(gudtCommandData(C_ヘッダー1).mstrCommand) = False Then
-                        .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
+                    If IsNumeric(gudtCommandData(1).mstrCommand) = False Then
+                        .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_LOGICAL_TRUE
                     Else
-                        If CInt(gudtCommandData(C_ヘッダー1).mstrCommand) = 0 Then
-                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
+                        If CInt(gudtCommandData(1).mstrCommand) = 0 Then
+                            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_LOGICAL_TRUE
                         Else
-                            Select Case CInt(gudtCommandData(C_ヘッダー1).mstrCommand)
+                            Select Case CInt(gudtCommandData(1).mstrCommand)
                                 Case 1
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm1_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm1_Chk = C_LOGICAL_TRUE
                                 Case 2
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm2_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm2_Chk = C_LOGICAL_TRUE
                                 Case 3
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm3_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm3_Chk = C_LOGICAL_TRUE
                                 Case 4
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm4_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm4_Chk = C_LOGICAL_TRUE
                                 Case 5
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm5_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm5_Chk = C_LOGICAL_TRUE
                                 Case 6
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_LOGICAL_TRUE
                                 Case Else
-                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_True
+                                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = C_LOGICAL_TRUE
                             End Select
                         End If
                     End If
@@ -763,16 +763,16 @@ Public Class mFrmMT2323
             Select Case intI
 
                 Case 0
-                    gudtCommandData(C_ヘッダー1).mstrCommand = strData(0)
+                    gudtCommandData(1).mstrCommand = strData(0)
 
                 Case 1
-                    gudtCommandData(C_ヘッダー2).mstrCommand = strData(1)
+                    gudtCommandData(2).mstrCommand = strData(1)
 
                 Case 2
-                    gudtCommandData(C_ヘッダー3).mstrCommand = strData(2)
+                    gudtCommandData(3).mstrCommand = strData(2)
 
                 Case 3
-                    gudtCommandData(C_ヘッダー4).mstrCommand = strData(3)
+                    gudtCommandData(4).mstrCommand = strData(3)
 
                 Case 4
                     gudtCommandData(5).mstrCommand = strData(4)
@@ -1123,10 +1123,10 @@ Public Class mFrmMT2323
         intLine = 0
 
         '進行状況バー制御
-        gFrmプリント範囲.CntFP.mcntFPintPbar(0) = gdtbMain.Rows.Count
+        gFrmプリント範囲.CntFP.mcntFPintPbar(C_最大) = gdtbMain.Rows.Count
         ' The progress maximum is the row count, and the current value advances by one for each
         ' row.
-        gFrmプリント範囲.CntFP.mcntFPintPbar(1) = intLine
+        gFrmプリント範囲.CntFP.mcntFPintPbar(C_現在) = intLine
 
         fncCSV_Write_Item = True     '初期化
 
@@ -1134,7 +1134,7 @@ Public Class mFrmMT2323
 
             '進行状況バー制御
             intLine = intLine + 1
-            gFrmプリント範囲.CntFP.mcntFPintPbar(1) = intLine
+            gFrmプリント範囲.CntFP.mcntFPintPbar(C_現在) = intLine
             Call gFrmプリント範囲.CntFP.cntsubFP_Disp(6)
 
             strSyukei = ""
@@ -1420,25 +1420,25 @@ Public Class mFrmMT2323
                 Case 1
                     intCNT = .gudtOutTable_1.Rows.Count
                     For intI = 0 To intCNT - 1
-                        Call subRowData_Syori(C_ヘッダー1, .gudtOutTable_1.Rows(intI))
+                        Call subRowData_Syori(1, .gudtOutTable_1.Rows(intI))
                     Next
 
                 Case 2
                     intCNT = .gudtOutTable_1.Rows.Count
                     For intI = 0 To intCNT - 1
-                        Call subRowData_Syori(C_ヘッダー2, .gudtOutTable_1.Rows(intI))
+                        Call subRowData_Syori(2, .gudtOutTable_1.Rows(intI))
                     Next
 
                 Case 3
                     intCNT = .gudtOutTable_1.Rows.Count
                     For intI = 0 To intCNT - 1
-                        Call subRowData_Syori(C_ヘッダー3, .gudtOutTable_1.Rows(intI))
+                        Call subRowData_Syori(3, .gudtOutTable_1.Rows(intI))
                     Next
 
                 Case 4
                     intCNT = .gudtOutTable_1.Rows.Count
                     For intI = 0 To intCNT - 1
-                        Call subRowData_Syori(C_ヘッダー4, .gudtOutTable_1.Rows(intI))
+                        Call subRowData_Syori(4, .gudtOutTable_1.Rows(intI))
                     Next
 
                 Case 5
@@ -1776,7 +1776,7 @@ Public Class mFrmMT2323
 #Region "　表示処理"
 
             '進行状況バー制御
-            .CntFP.mcntFPintPbar(1) = 0
+            .CntFP.mcntFPintPbar(C_現在) = 0
             Call .CntFP.cntsubFP_Disp(6)
             .CntFP.mcntFPstrMsg = ""                'MSG表示内容制御処理
             Call .CntFP.cntsubFP_Disp(5)
@@ -1952,7 +1952,7 @@ Public Class mFrmMT2323
     ''' <summary>
     ''' Checks two preconditions: no field is flagged in error, and at least one of the two store
     ''' checkboxes is checked. With neither box checked, gblnItemTenpo and gblnAllTenpo are both
-    ''' False and subRowData_Syori would add no rows. Both failures show message C_F設定.
+    ''' False and subRowData_Syori would add no rows. Both failures show message 17.
     ''' </summary>
     Private Function fnc実行条件チェック() As Boolean
 #Region "　実行条件チェック処理　"
@@ -1966,7 +1966,7 @@ Public Class mFrmMT2323
             If .mblnERR_On = C_LOGICAL_TRUE Then
                 '設定してください
                 With gobjCommDB
-                    If .FncGET_MSG(C_F設定, C_F設定) = C_LOGICAL_TRUE Then
+                    If .FncGET_MSG(17, 17) = C_LOGICAL_TRUE Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
@@ -1978,7 +1978,7 @@ Public Class mFrmMT2323
             If .chk1_1.Checked = C_LOGICAL_FALSE And .chk1_2.Checked = C_LOGICAL_FALSE Then
                 '全てｏｒ一部でも選択して設定してください
                 With gobjCommDB
-                    If .FncGET_MSG(C_F設定, C_F設定) = C_LOGICAL_TRUE Then
+                    If .FncGET_MSG(17, 17) = C_LOGICAL_TRUE Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
@@ -2342,7 +2342,7 @@ Public Class mFrmMT2323
             ' This sums the raw row counts of all passes and is only a running figure.
             ' sub印刷対象ﾃﾞｰﾀ抽出 later replaces mdecRec_Cnt with the filtered row count.
             mdecRec_Cnt = mdecRec_Cnt + gFrm集計明細.gudtOutTable_1.Rows.Count
-            Call subdtbData_To_dtbMain_Syori(C_ヘッダー1)
+            Call subdtbData_To_dtbMain_Syori(1)
 
             '進行状況バー制御
             .CntFP.mcntFPintPbar(C_現在) = 3
@@ -2373,7 +2373,7 @@ Public Class mFrmMT2323
             gFrm集計明細.ShowDialog()
 
             mdecRec_Cnt = mdecRec_Cnt + gFrm集計明細.gudtOutTable_1.Rows.Count
-            Call subdtbData_To_dtbMain_Syori(C_ヘッダー2)
+            Call subdtbData_To_dtbMain_Syori(2)
 
             '進行状況バー制御
             .CntFP.mcntFPintPbar(C_現在) = 5
@@ -2403,7 +2403,7 @@ Public Class mFrmMT2323
             gFrm集計明細.ShowDialog()
 
             mdecRec_Cnt = mdecRec_Cnt + gFrm集計明細.gudtOutTable_1.Rows.Count
-            Call subdtbData_To_dtbMain_Syori(C_ヘッダー3)
+            Call subdtbData_To_dtbMain_Syori(3)
 
             '進行状況バー制御
             .CntFP.mcntFPintPbar(C_現在) = 7
@@ -2433,7 +2433,7 @@ Public Class mFrmMT2323
             gFrm集計明細.ShowDialog()
 
             mdecRec_Cnt = mdecRec_Cnt + gFrm集計明細.gudtOutTable_1.Rows.Count
-            Call subdtbData_To_dtbMain_Syori(C_ヘッダー4)
+            Call subdtbData_To_dtbMain_Syori(4)
 
             '進行状況バー制御
             .CntFP.mcntFPintPbar(C_現在) = 9
@@ -2735,7 +2735,7 @@ Public Class mFrmMT2323
             Call .CntFP.cntsubFP_Disp(5)
             ' At this point mdecRec_Cnt is the count kept by sub印刷対象ﾃﾞｰﾀ抽出, not the summed raw
             ' counts of the passes.
-            If mdecRec_Cnt = C_False Then
+            If mdecRec_Cnt = 0 Then
                 '15:対象データがありません。
                 With gobjCommDB
                     If .FncGET_MSG(15, 15) = C_LOGICAL_TRUE Then
@@ -2747,7 +2747,7 @@ Public Class mFrmMT2323
                 Else
                     .txt日付From.Focus()
                 End If
-                .CntFP.mcntFPintPbar(C_現在) = C_False
+                .CntFP.mcntFPintPbar(C_現在) = 0
                 Call .CntFP.cntsubFP_Disp(6)
             End If
 
