@@ -607,12 +607,7 @@ Public Class RptMT2323_Out
     Private Sub RptMT2323_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         ' Called once for each detail row. Each call copies row mintI of gdtbMain into the unbound
         ' Fields and then advances mintI, and EOF = True ends the data.
-        Dim intSkipMeisaiKmoku_MAX, j As Integer
-        Dim intTENPO As Integer
-        Dim strTENPO_NM As String
         Dim intBUMON As Integer
-        Dim intJ As Integer = 0
-        intSkipMeisaiKmoku_MAX = gdtbMain.Columns.Count
 
         Dim strBUMON_NM As String = ""
 

@@ -591,18 +591,18 @@ Public Class mFrmMT2323
         mstrXml画面定義_File = gstrAPL_PATH + mstr画面定義_File
         'ファイルの存在チェック
         If System.IO.File.Exists(mstrXml画面定義_File) Then
-            Dim sr As StreamReader = New StreamReader((mstrXml画面定義_File), Shift_JIS)
+            Dim sr As StreamReader = New StreamReader(mstrXml画面定義_File, Shift_JIS)
             Try
                 mXml画面定義 = CType(serializer.Deserialize(sr), XmlData)
                 sr.Close()
 
                 Call subXml_to_項目Data()
             Catch ex As Exception
-                Dim objDB As clsCommDB.mclsCommDB = gobjCommDB
-                If objDB.FncGET_MSG(90, 90) = C_LOGICAL_TRUE Then         'K090:一覧で使用するXmlファイルがありません。
-                    MsgBox(objDB.mstrMsg_1)
-                End If
-                objDB = Nothing
+                With gobjCommDB
+                    If .FncGET_MSG(90, 90) = C_LOGICAL_TRUE Then         'K090:一覧で使用するXmlファイルがありません。
+                        MsgBox(.mstrMsg_1)
+                    End If
+                End With
                 sr.Close()
                 Me.Enabled = True               'Mono は無効のフォームを閉じない
                 Me.Close()
@@ -936,7 +936,6 @@ Public Class mFrmMT2323
     ''' </summary>
     Private Sub subＣＳＶ書出処理()
 
-        Dim strCSV_書込File_Name As String              'CSV書込みFILE名称
         Dim intRtn As Integer                           'SUB RETURN VALUE
 
 #Region "　ＣＳＶ書出し　"
@@ -960,7 +959,6 @@ Public Class mFrmMT2323
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
 
         gobjCommDB.pfcCSV_Write_Main()                              'パスサーチ処理を呼ぶ
-        strCSV_書込File_Name = gobjCommDB.mstrCSV_Write_File_Name   'CSV書込みFILE名称をメンバー変数に設定
         intRtn = gobjCommDB.mintCSV_Write_Status                           'SUB RETURN VALUE
 
         If intRtn = C_FILE_PATH_SELECT_OK Then                             'ファイル選択２ＵＢ正常終了
@@ -1113,13 +1111,10 @@ Public Class mFrmMT2323
     Private Function fncCSV_Write_Item() As Boolean
 #Region "　CSV項目書込み処理　"
 
-        Dim intCount As Integer              'テーブルカラム数
         Dim strSyukei As String
-        Dim Args() As Object = New Object(0) {}
         Dim intLine As Integer
 
 
-        intCount = gdtbMain.Columns.Count
         intLine = 0
 
         '進行状況バー制御
@@ -1888,9 +1883,7 @@ Public Class mFrmMT2323
 
                     '実行確認チェック
                     If mdecRec_Cnt <= 0 Then
-                        With gobjCommDB
-                            gFrmプリント範囲.CntFP.mcntFPstrMsg = ""                'MSG表示内容制御処理
-                        End With
+                        .CntFP.mcntFPstrMsg = ""                'MSG表示内容制御処理
                         Call .CntFP.cntsubFP_Disp(5)
                         Exit Sub
                     End If
@@ -2206,7 +2199,6 @@ Public Class mFrmMT2323
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
 
         gobjCommDB.pfcCSV_Write_Main()                            'パスサーチ処理を呼ぶ
-        Dim strCSV_書込File_Name As String = gobjCommDB.mstrCSV_Write_File_Name 'CSV書込みFILE名称をメンバー変数に設定
         Dim intRtn As Integer = gobjCommDB.mintCSV_Write_Status
 
         If intRtn = C_FILE_PATH_SELECT_OK Then                     'ファイル選択２ＵＢ正常終了
